@@ -1,0 +1,21 @@
+Namespace Domain
+''' <summary>
+''' Parent of one marriage party.
+''' </summary>
+Public Class MarriagePartyParent
+    Public Property ID As Integer
+    Public Property PartyID As Integer
+    Public Property FirstName As String
+    Public Property MiddleName As String
+    Public Property LastName As String
+    Public Property FullName As String
+    Public Property City As String
+    Public Property State As Integer?
+    Public Property Type As Integer
+    Public Property Location As String
+    Public Property MaidenName As String
+    Public Property POB As Integer?
+    Public Property Address As String
+    Public Property Zip As String
+End Class
+End Namespace
