@@ -72,11 +72,12 @@ Public Class MarriageWitnessProvider : Inherits AMarriageWitnessProvider
     End Function
 
     ''' <summary>
-    ''' Maps one reader row to a MarriageWitness. WitnessID is not read, so the returned ID stays at
-    ''' its default.
+    ''' Maps one reader row to a MarriageWitness, its WitnessID included, so that an update of it
+    ''' finds its row.
     ''' </summary>
     Private Function MarriageWitnessCreator(ByVal reader As System.Data.IDataReader) As Object
         Dim witness As New MarriageWitness
+        Dim nWitnessID As Integer = reader.Item("WitnessID")
         ' No DBNull check here, so a NULL LicenseID throws on conversion.
         Dim nLicenseID As Integer = reader.Item("LicenseID")
         ' Concatenating with "" turns a DBNull text column into an empty string instead of failing
@@ -104,6 +105,7 @@ Public Class MarriageWitnessProvider : Inherits AMarriageWitnessProvider
         Dim nCredentialsRecorded As String = reader.Item("CredentialsRecorded") & ""
         Dim nTelephoneNumber As String = reader.Item("TelephoneNumber") & ""
 
+        witness.ID = nWitnessID
         witness.LicenseID = nLicenseID
         witness.Name = nName
         witness.City = nCity
