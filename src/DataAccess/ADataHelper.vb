@@ -20,13 +20,13 @@ Namespace DataAccess
         ''' Runs the INSERT and returns the identity of the new row, or T's default when the table
         ''' has none.
         ''' </summary>
-        Public Function Insert(Of T)(ByVal sql As String, ByVal parameters As List(Of IDbDataParameter)) As T
+        Protected Function Insert(Of T)(ByVal sql As String, ByVal parameters As List(Of IDbDataParameter)) As T
             Dim id As Object = Execute(sql & "; SELECT SCOPE_IDENTITY()", parameters, Function(command) command.ExecuteScalar())
             If id Is Nothing OrElse IsDBNull(id) Then Return Nothing
             Return CType(Convert.ChangeType(id, GetType(T)), T)
         End Function
 
-        Public Sub Update(ByVal sql As String, ByVal parameters As List(Of IDbDataParameter))
+        Protected Sub Update(ByVal sql As String, ByVal parameters As List(Of IDbDataParameter))
             Execute(sql, parameters, Function(command) command.ExecuteNonQuery())
         End Sub
 
@@ -34,7 +34,7 @@ Namespace DataAccess
         ''' Hands the first row to creator and returns what it built, or Nothing when no row
         ''' matches.
         ''' </summary>
-        Public Function GetSingleItemQuery(Of T)(ByVal sql As String, ByVal creator As Func(Of IDataReader, Object)) As T
+        Protected Function GetSingleItemQuery(Of T)(ByVal sql As String, ByVal creator As Func(Of IDataReader, Object)) As T
             Return Execute(sql, Nothing, Function(command As IDbCommand) As T
                                              Using reader As IDataReader = command.ExecuteReader()
                                                  If reader.Read() Then Return CType(creator(reader), T)
@@ -47,7 +47,7 @@ Namespace DataAccess
         ''' Fills a new T from the first row: each column sets the writable property of the same
         ''' name, compared without case. NULL columns and columns with no such property are skipped.
         ''' </summary>
-        Public Function GetSingleItemQuery(Of T As New)(ByVal sql As String) As T
+        Protected Function GetSingleItemQuery(Of T As New)(ByVal sql As String) As T
             Return GetSingleItemQuery(Of T)(sql, Function(reader As IDataReader)
                                                      Dim item As New T
                                                      For i As Integer = 0 To reader.FieldCount - 1
