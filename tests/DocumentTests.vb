@@ -48,6 +48,12 @@ Public Class DocumentTests
         Assert.Equal(0, document.eVendorID)
         Assert.Null(document.DocumentDate)
         Assert.Null(document.ExpirationDate)
+
+        DataController.Documents.UpdateDocument(document)
+        row = Database.Rows("SELECT * FROM Documents WHERE DocNumber = '" & number & "'")(0)
+        For Each column As String In {"CustomerID", "ReceiptID", "CreatorID", "LastModID", "Pages", "Paid"}
+            Assert.Equal(Of Object)(DBNull.Value, row(column))
+        Next
     End Sub
 
     <Fact>

@@ -149,7 +149,8 @@ Public Class DocumentProvider
     ''' <summary>
     ''' Maps one row to a Domain.Document. The String and Boolean columns are read without a DBNull
     ''' check, so those columns must be non-NULL, because converting DBNull to String or Boolean
-    ''' throws. Nullable numeric columns read NULL as 0, while date columns read NULL as Nothing.
+    ''' throws. Paid, Consideration, MortgageAmount and eVendorID read NULL as 0, which parameters()
+    ''' writes back as NULL; the other nullable columns read NULL as Nothing.
     ''' </summary>
     Private Function DocumentCreator(ByVal reader As IDataReader)
         'Create the Document object
@@ -172,13 +173,12 @@ Public Class DocumentProvider
         If Not IsDBNull(reader("RecordDateTime")) Then
             RecordDateTime = reader("RecordDateTime")
         End If
-        ' CustomerID defaults to 0 rather than Nothing, so a NULL column and a stored 0 read back
-        ' the same.
-        Dim CustID As Integer? = 0
+        ' A NULL CustomerID or ReceiptID stays Nothing, so an update writes it back as NULL.
+        Dim CustID As Integer? = Nothing
         If Not IsDBNull(reader("CustomerID")) Then
             CustID = reader("CustomerID")
         End If
-        Dim ReceiptID As Integer? = 0
+        Dim ReceiptID As Integer? = Nothing
         If Not IsDBNull(reader("ReceiptID")) Then
             ReceiptID = reader("ReceiptID")
         End If
@@ -198,11 +198,11 @@ Public Class DocumentProvider
         Dim Exempt As Boolean = reader("Exempt")
         Dim Charged As Boolean = reader("Charged")
         Dim TitleNumber As String = reader("TitleNumber")
-        Dim CreatorID As Integer? = 0
+        Dim CreatorID As Integer? = Nothing
         If Not IsDBNull(reader("CreatorID")) Then
             CreatorID = reader("CreatorID")
         End If
-        Dim LastModID As Integer? = 0
+        Dim LastModID As Integer? = Nothing
         If Not IsDBNull(reader("LastModID")) Then
             LastModID = reader("LastModID")
         End If
@@ -214,8 +214,8 @@ Public Class DocumentProvider
             DateReturned = reader("DateReturned")
         End If
 
-        ' Pages defaults to 0 when NULL, so callers cannot tell an unknown page count from zero.
-        Dim Pages As Integer? = 0
+        ' A NULL page count stays Nothing, so it is not read as zero pages.
+        Dim Pages As Integer? = Nothing
         If Not IsDBNull(reader("Pages")) Then
             Pages = reader("Pages")
         End If
