@@ -29,7 +29,7 @@ Module Program
         Dim document As Document = DataController.Documents.GetDocument("2024-000123", 1)
         DataController.Parties.StoreParties({New Party With {.DocumentID = document.DocID, .PartyName = "SMITH JOHN", .PartyType = 1, .SortOrder = 1},
                                              New Party With {.DocumentID = document.DocID, .PartyName = "JONES MARY", .PartyType = 2, .SortOrder = 2}})
-        DataController.legals.StoreLegal(New Legal With {.DocID = document.DocID, .Block = "4", .Lot = "12", .k = "LOT 12 BLOCK 4 OAK HILL ADDITION"})
+        DataController.legals.StoreLegal(New Legal With {.DocID = document.DocID, .Block = "4", .Lot = "12", .LegalDescription = "LOT 12 BLOCK 4 OAK HILL ADDITION"})
         Dim instrument As Instrument = DataController.Instruments.GetInstrumentByCode("WD")
 
         Console.WriteLine("Document {0}: number {1}, department {2}, recorded {3:yyyy-MM-dd HH:mm}, {4} pages, consideration {5:N2}",

@@ -44,9 +44,9 @@ Public Class StoreTests
     <Fact>
     Public Sub LegalsAreStored()
         Dim docId As Integer = Database.NextKey()
-        DataController.legals.StoreLegal(New Legal With {.DocID = docId, .SubdivisionID = 5, .CityID = 6, .Block = "4", .Lot = "12", .k = "LOT 12 BLOCK 4",
+        DataController.legals.StoreLegal(New Legal With {.DocID = docId, .SubdivisionID = 5, .CityID = 6, .Block = "4", .Lot = "12", .LegalDescription = "LOT 12 BLOCK 4",
                                          .LegalCompare = 41200, .LegalSort = 1, .Page = 3, .AbstractNumber = 77, .SurveyName = "OAK HILL"})
-        DataController.legals.StoreLegals({New Legal With {.DocID = docId, .k = "LOT 13"}, New Legal With {.DocID = docId, .k = "LOT 14"}})
+        DataController.legals.StoreLegals({New Legal With {.DocID = docId, .LegalDescription = "LOT 13"}, New Legal With {.DocID = docId, .LegalDescription = "LOT 14"}})
         Dim stored As DataRowCollection = Rows("Legals", "DocID = " & docId)
         Assert.Equal(3, stored.Count)
         Assert.Equal(Of Object)("LOT 12 BLOCK 4", stored(0)("Legal"))

@@ -39,7 +39,7 @@ Namespace DataAccess
       params.Add(New Parameter("@Twp", legal.Twp))
       params.Add(New Parameter("@Rge", legal.Rge))
       params.Add(New Parameter("@Sec", legal.Sec))
-      params.Add(New Parameter("@Legal", legal.k))
+      params.Add(New Parameter("@Legal", legal.LegalDescription))
       ' LegalCompare is stored as NULL only when it is exactly 0. Negative values are kept, unlike
       ' the > 0 test used for Page and AbstractNumber below.
       params.Add(New Parameter("@LegalCompare", If(legal.LegalCompare <> 0, legal.LegalCompare, System.Data.SqlTypes.SqlInt64.Null)))

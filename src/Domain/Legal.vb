@@ -1,6 +1,6 @@
 Namespace Domain
 ''' <summary>
-''' Legal description of a property. k holds the legal text. Page and AbstractNumber start at 0, which is stored as NULL.
+''' Legal description of a property. Page and AbstractNumber start at 0, which is stored as NULL.
 ''' </summary>
 Public Class Legal
     Public Property DocID As Integer
@@ -11,7 +11,7 @@ Public Class Legal
     Public Property Twp As String
     Public Property Rge As String
     Public Property Sec As String
-    Public Property k As String
+    Public Property LegalDescription As String
     Public Property LegalCompare As Long
     Public Property Notes As String
     Public Property Custom1 As String
