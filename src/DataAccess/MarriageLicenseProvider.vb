@@ -180,8 +180,7 @@ Public Class MarriageLicenseProvider : Inherits AMarriageLicenseProvider
     If Not IsDBNull(reader.Item("MarriageDate")) Then dMarriageDate = reader.Item("MarriageDate")
     Dim iIssuedBy As Nullable(Of Integer) = Nothing
     If Not IsDBNull(reader.Item("IssuedBy")) Then iIssuedBy = reader.Item("IssuedBy")
-    ' sIssuedBy holds the IssuedByTitle column. The integer IssuedBy column is in iIssuedBy.
-    Dim sIssuedBy As String = reader.Item("IssuedByTitle") & ""
+    Dim sIssuedByTitle As String = reader.Item("IssuedByTitle") & ""
     Dim sIssuedByCounty As String = reader.Item("IssuedByCounty") & ""
     Dim bPrintStats As Boolean = reader.Item("PrintStats")
     Dim iDocId As Nullable(Of Integer) = Nothing
@@ -194,10 +193,8 @@ Public Class MarriageLicenseProvider : Inherits AMarriageLicenseProvider
     Dim sHowRelated As String = reader.Item("HowRelated") & ""
     Dim sCeremonyCity As String = reader.Item("CeremonyCity") & ""
     Dim sCeremonyCounty As String = reader.Item("CeremonyCounty") & ""
-    Dim iRecordedBy As Nullable(Of Integer) = Nothing
-    ' The local iRecordedBy carries the RecordedDocID column and is assigned to l.RecordedDocID
-    ' below.
-    If Not IsDBNull(reader.Item("RecordedDocID")) Then iRecordedBy = reader.Item("RecordedDocID")
+    Dim iRecordedDocId As Nullable(Of Integer) = Nothing
+    If Not IsDBNull(reader.Item("RecordedDocID")) Then iRecordedDocId = reader.Item("RecordedDocID")
     Dim iCeremonyState As Nullable(Of Integer) = Nothing
     If Not IsDBNull(reader.Item("CeremonyState")) Then iCeremonyState = reader.Item("CeremonyState")
     Dim dReturnedDate As Nullable(Of Date) = Nothing
@@ -219,10 +216,8 @@ Public Class MarriageLicenseProvider : Inherits AMarriageLicenseProvider
     Dim sMarriageLocation As String = reader.Item("MarriageLocation") & ""
     Dim dRecordedDate As Nullable(Of Date) = Nothing
     If Not IsDBNull(reader.Item("RecordedDate")) Then dRecordedDate = reader.Item("RecordedDate")
-    Dim iRecordedByTitle As Nullable(Of Integer) = Nothing
-    ' The local iRecordedByTitle carries the integer RecordedBy column and is assigned to
-    ' l.RecordedBy. The title text is in sRecordedByTitle.
-    If Not IsDBNull(reader.Item("RecordedBy")) Then iRecordedByTitle = reader.Item("RecordedBy")
+    Dim iRecordedBy As Nullable(Of Integer) = Nothing
+    If Not IsDBNull(reader.Item("RecordedBy")) Then iRecordedBy = reader.Item("RecordedBy")
     Dim sRecordedByTitle As String = reader.Item("RecordedByTitle") & ""
     Dim sMailToStreet As String = reader.Item("MailToStreet") & ""
     Dim sMailToCity As String = reader.Item("MailToCity") & ""
@@ -251,7 +246,7 @@ Public Class MarriageLicenseProvider : Inherits AMarriageLicenseProvider
     l.ApplicationDate = dApplicationDate
     l.MarriageDate = dMarriageDate
     l.IssuedBy = iIssuedBy
-    l.IssuedByTitle = sIssuedBy
+    l.IssuedByTitle = sIssuedByTitle
     l.IssuedByCounty = sIssuedByCounty
     l.PrintStats = bPrintStats
     l.DocID = iDocId
@@ -262,7 +257,7 @@ Public Class MarriageLicenseProvider : Inherits AMarriageLicenseProvider
     l.HowRelated = sHowRelated
     l.CeremonyCity = sCeremonyCity
     l.CeremonyCounty = sCeremonyCounty
-    l.RecordedDocID = iRecordedBy
+    l.RecordedDocID = iRecordedDocId
     l.CeremonyState = iCeremonyState
     l.ReturnedDate = dReturnedDate
     l.ReturnedBy = iReturnedBy
@@ -277,7 +272,7 @@ Public Class MarriageLicenseProvider : Inherits AMarriageLicenseProvider
     l.IssueDate = dIssueDate
     l.MarriageLocation = sMarriageLocation
     l.RecordedDate = dRecordedDate
-    l.RecordedBy = iRecordedByTitle
+    l.RecordedBy = iRecordedBy
     ' This maps the column RecordedByTitle to the property RecordeByTitle.
     l.RecordeByTitle = sRecordedByTitle
     l.MailToStreet = sMailToStreet

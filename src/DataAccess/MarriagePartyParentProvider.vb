@@ -76,7 +76,7 @@ Public Class MarriagePartyParentProvider
     End Function
 
     Private Function MarriagePartyParentCreator(ByVal reader As System.Data.IDataReader) As Object
-        Dim marriageparty As New Domain.MarriagePartyParent
+        Dim marriagepartyparent As New Domain.MarriagePartyParent
         Dim partyid = CInt(reader("PartyID"))
         ' Appending "" turns a DBNull text column into an empty string before CStr, so null text
         ' columns read back as "" and never as Nothing.
@@ -99,22 +99,22 @@ Public Class MarriagePartyParentProvider
         Dim zip = CStr(reader("Zip") & "")
         Dim maiden = CStr(reader("MaidenName") & "")
 
-        marriageparty.PartyID = partyid
-        marriageparty.FirstName = firstname
-        marriageparty.MiddleName = middlename
-        marriageparty.LastName = lastname
-        marriageparty.FullName = fullname
-        marriageparty.City = city
-        marriageparty.State = state
-        marriageparty.POB = pob
-        marriageparty.Type = typ
-        marriageparty.ID = id
-        marriageparty.Location = loc
-        marriageparty.Address = address
-        marriageparty.Zip = zip
-        marriageparty.MaidenName = maiden
+        marriagepartyparent.PartyID = partyid
+        marriagepartyparent.FirstName = firstname
+        marriagepartyparent.MiddleName = middlename
+        marriagepartyparent.LastName = lastname
+        marriagepartyparent.FullName = fullname
+        marriagepartyparent.City = city
+        marriagepartyparent.State = state
+        marriagepartyparent.POB = pob
+        marriagepartyparent.Type = typ
+        marriagepartyparent.ID = id
+        marriagepartyparent.Location = loc
+        marriagepartyparent.Address = address
+        marriagepartyparent.Zip = zip
+        marriagepartyparent.MaidenName = maiden
 
-        Return marriageparty
+        Return marriagepartyparent
     End Function
 End Class
 End Namespace

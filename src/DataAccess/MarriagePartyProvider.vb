@@ -234,8 +234,8 @@ Namespace DataAccess
             Dim telephone As String = reader("TelephoneNumber") & ""
             Dim email As String = reader("EmailAddress") & ""
             Dim suffix As String = reader("Suffix") & ""
-            Dim divsupport As Boolean? = Nothing
-            If Not IsDBNull(reader("DivorcedLast30")) Then divsupport = reader("DivorcedLast30")
+            Dim divorcedlast30 As Boolean? = Nothing
+            If Not IsDBNull(reader("DivorcedLast30")) Then divorcedlast30 = reader("DivorcedLast30")
             Dim either As Boolean? = Nothing
             If Not IsDBNull(reader("EitherMarried")) Then either = reader("EitherMarried")
             Dim del As Boolean? = Nothing
@@ -305,7 +305,7 @@ Namespace DataAccess
             marriageparty.BirthCounty = brthcounty
             marriageparty.Telephone = telephone
             marriageparty.EmailAddress = email
-            marriageparty.DivorcedLast30 = divsupport
+            marriageparty.DivorcedLast30 = divorcedlast30
             marriageparty.EitherMarried = either
             marriageparty.DelinquentSupport = del
             marriageparty.RelatedToApplicant = rel
