@@ -87,7 +87,7 @@ Public Class DocumentProvider
         Params.Add(New Parameter("@DepartmentID", document.DepartmentID))
         ' Converting to SqlDateTime throws when the date falls outside the SqlDateTime range, so
         ' every non-empty date must lie within it.
-        Params.Add(New Parameter("@DocDate", DbType.DateTime, If(document.DocumentDate.HasValue, CObj(CType(document.DocumentDate.Value, SqlTypes.SqlDateTime)), SqlTypes.SqlDateTime.Null)))
+        Params.Add(New Parameter("@DocDate", DbType.DateTime, If(document.DocumentDate.HasValue, CType(document.DocumentDate.Value, SqlTypes.SqlDateTime), SqlTypes.SqlDateTime.Null)))
         Params.Add(New Parameter("@RecDateTime", document.RecordDateTime))
         Params.Add(New Parameter("@Pages", document.Pages))
         Params.Add(New Parameter("@CustId", document.CustomerID))
@@ -95,7 +95,7 @@ Public Class DocumentProvider
         Params.Add(New Parameter("@InternalNotes", document.InternalNotes))
         ' Consideration must hold a value, because .Value on an empty Decimal? throws. Objects
         ' built by DocumentCreator always hold one, since NULL is read as zero.
-        Params.Add(New Parameter("@Consideration", DbType.Currency, If(document.Consideration.Value > Decimal.Zero, CObj(CType(document.Consideration.Value, SqlTypes.SqlDecimal)), SqlTypes.SqlDecimal.Null)))
+        Params.Add(New Parameter("@Consideration", DbType.Currency, If(document.Consideration.Value > Decimal.Zero, CType(document.Consideration.Value, SqlTypes.SqlDecimal), SqlTypes.SqlDecimal.Null)))
         Params.Add(New Parameter("@UCCDesc", document.UCCDesc))
         Params.Add(New Parameter("@ReturnTo", document.ReturnTo))
         Params.Add(New Parameter("@ReturnAdd1", document.ReturnAdd1))
@@ -103,7 +103,7 @@ Public Class DocumentProvider
         Params.Add(New Parameter("@ReturnCity", document.ReturnCity))
         Params.Add(New Parameter("@ReturnState", document.ReturnState))
         Params.Add(New Parameter("@ReturnZip", document.ReturnZip))
-        Params.Add(New Parameter("@DateReturned", DbType.DateTime, If(document.DateReturned.HasValue, CObj(CType(document.DateReturned.Value, SqlTypes.SqlDateTime)), SqlTypes.SqlDateTime.Null)))
+        Params.Add(New Parameter("@DateReturned", DbType.DateTime, If(document.DateReturned.HasValue, CType(document.DateReturned.Value, SqlTypes.SqlDateTime), SqlTypes.SqlDateTime.Null)))
         Params.Add(New Parameter("@FileNumber", document.FileNumber))
         Params.Add(New Parameter("@DateCreated", document.CreateDateTime))
         Params.Add(New Parameter("@CreatorID", document.CreatorID))
@@ -115,17 +115,17 @@ Public Class DocumentProvider
         Params.Add(New Parameter("@ReceivedFrom", document.ReceivedFrom))
         ' Paid must hold a value for the same reason as Consideration. A stored NULL is read back
         ' as zero, and zero is written back as NULL, so the NULL survives a round trip.
-        Params.Add(New Parameter("@Paid", DbType.Currency, If(document.Paid.Value > Decimal.Zero, CObj(CType(document.Paid.Value, SqlTypes.SqlDecimal)), SqlTypes.SqlDecimal.Null)))
-        Params.Add(New Parameter("@ValidatedDate", DbType.DateTime, If(document.ValidatedDate.HasValue, CObj(CType(document.ValidatedDate.Value, SqlTypes.SqlDateTime)), SqlTypes.SqlDateTime.Null)))
+        Params.Add(New Parameter("@Paid", DbType.Currency, If(document.Paid.Value > Decimal.Zero, CType(document.Paid.Value, SqlTypes.SqlDecimal), SqlTypes.SqlDecimal.Null)))
+        Params.Add(New Parameter("@ValidatedDate", DbType.DateTime, If(document.ValidatedDate.HasValue, CType(document.ValidatedDate.Value, SqlTypes.SqlDateTime), SqlTypes.SqlDateTime.Null)))
         ' An eVendorID of zero or below is stored as NULL. This matches DocumentCreator, which
         ' reads NULL as 0.
-        Params.Add(New Parameter("@eVendorID", DbType.Int32, If(document.eVendorID.Value > 0, CObj(CType(document.eVendorID.Value, SqlTypes.SqlInt32)), SqlTypes.SqlInt32.Null)))
+        Params.Add(New Parameter("@eVendorID", DbType.Int32, If(document.eVendorID.Value > 0, CType(document.eVendorID.Value, SqlTypes.SqlInt32), SqlTypes.SqlInt32.Null)))
         Params.Add(New Parameter("@Exempt", document.Exempt))
         Params.Add(New Parameter("@Charged", document.Charged))
         Params.Add(New Parameter("@ReleasedBy", document.ReleasedBy))
         Params.Add(New Parameter("@TitleNumber", document.TitleNumber))
-        Params.Add(New Parameter("@ExpirationDate", DbType.DateTime, If(document.ExpirationDate.HasValue, CObj(CType(document.ExpirationDate.Value, SqlTypes.SqlDateTime)), SqlTypes.SqlDateTime.Null)))
-        Params.Add(New Parameter("@MortgageAmount", DbType.Currency, If((document.MortgageAmount > Decimal.Zero), CObj(CType(document.MortgageAmount, SqlTypes.SqlDecimal)), SqlTypes.SqlDecimal.Null)))
+        Params.Add(New Parameter("@ExpirationDate", DbType.DateTime, If(document.ExpirationDate.HasValue, CType(document.ExpirationDate.Value, SqlTypes.SqlDateTime), SqlTypes.SqlDateTime.Null)))
+        Params.Add(New Parameter("@MortgageAmount", DbType.Currency, If((document.MortgageAmount > Decimal.Zero), CType(document.MortgageAmount, SqlTypes.SqlDecimal), SqlTypes.SqlDecimal.Null)))
 
         Return Params
     End Function
@@ -135,15 +135,13 @@ Public Class DocumentProvider
     ''' same position and a matching entry in parameters().
     ''' </summary>
     Public Function tSql() As String
-        Dim Sql As String = "INSERT INTO Documents " & _
+        Return "INSERT INTO Documents " & _
          "(DocNumber, DepartmentID, DocumentDate, RecordDateTime, Pages, CustomerID, Notes, InternalNotes, Consideration, UCCDesc, ReturnTo, ReturnAdd1, ReturnAdd2, ReturnCity, ReturnState, ReturnZip, " & _
          "DateReturned, FileNumber, CreateDateTime, CreatorID, LastModDateTime, LastModID, ReceivedFrom, Paid, ReleasedBy, Exempt, Charged, TitleNumber, ValidatedDate, eVendorID, ReceiptID, eRecorded, " & _
          "PrintReturnLabel, ExpirationDate, MortgageAmount) VALUES " & _
          "(@DocNumber, @DepartmentID, @DocDate, @RecDateTime, @Pages, @CustID, @Notes, @InternalNotes, @Consideration, @UCCDesc, @ReturnTo, @ReturnAdd1, @ReturnAdd2, @ReturnCity, @ReturnState, @ReturnZip, " & _
          "@DateReturned, @FileNumber, @DateCreated, @CreatorID, @LastModDate, @ModID, @ReceivedFrom, @Paid, @ReleasedBy, @Exempt, @Charged, @TitleNumber, @ValidatedDate, @eVendorID, @ReceiptID, @ERecorded, " & _
          "@PrintReturnLabels, @ExpirationDate, @MortgageAmount)"
-
-        Return Sql
     End Function
 
     ''' <summary>

@@ -88,9 +88,9 @@ Public Class MarriagePartyParentProvider
         Dim state As Integer? = Nothing
         ' State and POB are nullable columns, so they are checked for DBNull first; a null column
         ' leaves the property as Nothing instead of failing the conversion.
-        If Not IsDBNull(reader("State")) Then state = CType(reader("State"), Integer?)
+        If Not IsDBNull(reader("State")) Then state = reader("State")
         Dim pob As Integer? = Nothing
-        If Not IsDBNull(reader("POB")) Then pob = CType(reader("POB"), Integer?)
+        If Not IsDBNull(reader("POB")) Then pob = reader("POB")
         Dim typ = CInt(reader("Type"))
         ' PartyID, Type and ParentID are read with CInt, so a NULL in any of them throws here.
         Dim id = CInt(reader("ParentID"))

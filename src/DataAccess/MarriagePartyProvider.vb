@@ -17,11 +17,11 @@ Namespace DataAccess
         End Sub
 
         ''' <summary>
-        ''' The value returned by Insert is kept only in a local variable, so marriageparty.ID is
-        ''' not changed by storing.
+        ''' The value returned by Insert is not kept, so marriageparty.ID is not changed by
+        ''' storing.
         ''' </summary>
         Private Sub StoreSingleMarriageParty(ByVal marriageparty As ConversionStorage.Domain.MarriageParty)
-            Dim id As Integer = Me.Insert(Of Integer)(tSql, parameters(marriageparty))
+            Me.Insert(Of Integer)(tSql, parameters(marriageparty))
         End Sub
 
         ''' <summary>
@@ -30,7 +30,7 @@ Namespace DataAccess
         ''' </summary>
         Public Overrides Sub StoreMarriageParties(ByVal marriageparties As System.Collections.Generic.IEnumerable(Of Domain.MarriageParty))
             For Each marriageparty In marriageparties
-                Dim id As Integer = Me.Insert(Of Integer)(tSql, parameters(marriageparty))
+                Me.Insert(Of Integer)(tSql, parameters(marriageparty))
             Next
         End Sub
 
