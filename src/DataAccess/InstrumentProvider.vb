@@ -77,8 +77,8 @@ Namespace DataAccess
     End Function
 
     ''' <summary>
-    ''' The column list and the VALUES list are in different orders. Columns are matched to
-    ''' placeholders by position in the statement, and values are matched to placeholders by name.
+    ''' Columns are matched to placeholders by position in the statement, so both lists keep the
+    ''' same order, and values are matched to placeholders by name.
     ''' </summary>
     Public Function tSql() As String
       Return ("INSERT INTO Instruments (Name, Code,BookTypeID, Party1, Party2, IsDocumentType, " & "Active, CanRelease, Restricted, ShowMainTab, ShowFeeTab, ShowRelatingTab, ShowLegalsTab, ShowExtendedTab, ShowAssessorTab, ShowCollateralTab, FeeStructureID, FieldGroupID, DocLabel, DocLabel2, LienSearch, WorkflowSchemaID, " & "SalesReport, eRecord, MortgageRegistration, PT55, HasLabelsDefined, ExportToiDoc, FileNumberGroupID, eRecordingSchemaID)" & " VALUES (@Name,@Code,@BookTypeID,@Party1,@Party2, @IsDocumentType,@Active, @CanRelease,@Restricted,@ShowMainTab, @ShowFeeTab, @ShowRelatingTab,@ShowLegalsTab, @ShowExtendedTab, @ShowAssessorTab, @ShowCollateralTab, @FeeStructureID, @FieldGroupID," & " @DocLabel, @DocLabel2, @LienSearch, @WorkflowSchemaID, @SalesReport, @eRecord, @MortgageReg, @PT55, @HasLabelsDefined, @ExportToiDoc, @FileNumberGroupID, @eRecordingSchemaID)")
